@@ -11,6 +11,7 @@ Public Class LeerArchivo
     Private oLinea1 As Linea1
     Private oLinea2 As Linea2
     Private oLinea3 As Linea3
+    Private oLineas1DTO As Lineas1DTO
     Private strNombreSistemas As String = "Validador Archivo de Venta Solución Fiscal"
     ''' <summary>
     ''' Created when missing by both the constructor and ValidarArchivo.
@@ -79,7 +80,7 @@ Public Class LeerArchivo
 
 #Region "Metodos"
 
-    Private Function ValidarArchivo() As Boolean
+    Public Function ValidarArchivo() As Boolean
         If String.IsNullOrEmpty(strLVMLeer) Then
             Return False
         End If
@@ -103,6 +104,7 @@ Public Class LeerArchivo
             intSecLinea2 = 0
             strRNC = String.Empty
             strPeriodo = String.Empty
+            oLineas1DTO = New Lineas1DTO
 
             If strLVMLeer IsNot Nothing Then
                 FileReader = New IO.StreamReader(strLVMLeer)
@@ -163,6 +165,7 @@ Public Class LeerArchivo
                             .CantidadErrores = lngErrores
                             .LineaNumero = intLinea
                             .Linea = strLineaLeida
+                            .Lineas1DTO = oLineas1DTO
                         End With
                         Call oLinea1.Validar()
                         lngErrores = oLinea1.CantidadErrores
@@ -198,12 +201,20 @@ Public Class LeerArchivo
                             Call CerrarArchivos()
                             Return False
                         End If
+                        ' Its messages are logged but do not add to the error count.
+                        Call oLinea2.AssingValues(aPipes)
                     End If
                     'Fin Linea Tipo 2
 
                 End If
             Loop
             'Fin Validar Linea Tipo 1 y 2 del Detalle
+
+            'Validar los Z de cada Impresora
+            Dim strZ As String = oLineas1DTO.ValidarRepeticionesZ()
+            If strZ <> String.Empty Then Call Utility.InformacionInsertar(strZ)
+            strZ = oLineas1DTO.ValidarZFaltan()
+            If strZ <> String.Empty Then Call Utility.InformacionInsertar(strZ)
 
             If lngErrores > 0 Then Return False
 
@@ -308,7 +319,7 @@ Salida:
             If dr = System.Windows.Forms.DialogResult.OK Then
                 ' These are dialog options, true by default, not checks on the chosen file.
                 If oFD.CheckFileExists And oFD.CheckPathExists Then
-                    AbrirArchivo = oFD.FileName
+                    strLVMLeer = oFD.FileName
                 End If
             End If
         Catch ex As AccessViolationException

@@ -80,7 +80,7 @@ Public Class SecuenciaYDuplicados
                     End Try
 
                 Catch ex2 As Exception
-                    strMensaje = strMensaje & "Error introduciendo la información en la linea " & IntNumLinea.ToString & Environment.NewLine
+                    strMensaje = strMensaje & "Error introduciendo la información en la linea " & (IntNumLinea + 1).ToString & Environment.NewLine
                 End Try
                 ' Added even when a step above failed, keeping only the fields set before the
                 ' failure.
@@ -102,8 +102,8 @@ Public Class SecuenciaYDuplicados
         Dim strMensaje As String = String.Empty
         Dim strSeparator As String = String.Empty
 
-        ' Groups by the full NIF; each repeated NIF is listed with all its NoFila values, comma
-        ' separated. An empty string means no duplicates.
+        ' Groups by the full NIF; each repeated NIF is listed with all its file lines (NoFila plus
+        ' one), comma separated. An empty string means no duplicates.
         Dim queryDuplicates = (From n In lstTransacciones
                                Group By n.NIF
                                Into DuplicatedObjects = ToList(), Count()).Where(Function(x) x.Count > 1).ToList
@@ -113,7 +113,7 @@ Public Class SecuenciaYDuplicados
                 strMensaje &= "El NIF " & item.NIF & " está duplicado en las líneas "
                 strSeparator = String.Empty
                 For Each linea As NifValidate In item.DuplicatedObjects
-                    strMensaje = strMensaje & strSeparator & linea.NoFila
+                    strMensaje = strMensaje & strSeparator & (linea.NoFila + 1)
                     strSeparator = ", "
                 Next
                 strMensaje &= Environment.NewLine
