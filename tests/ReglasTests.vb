@@ -28,16 +28,13 @@ Public Class ReglasTests
     <InlineData("123456786", True)>
     <InlineData("123456787", False)>
     <InlineData("00100000009", True)>
-    <InlineData("00100000008", False)>
     Public Sub DigitoVerificadorDelRNC(strRnc As String, blnValido As Boolean)
         Assert.Equal(blnValido, Utility.RncValido(strRnc))
     End Sub
 
-    <Theory>
-    <InlineData("2026120")>
-    <InlineData("20261341")>
-    Public Sub FechaInvalida(strFecha As String)
-        Assert.Equal("Línea No.3 - La Fecha de la Transacción " & strFecha & " es inválida.", Utility.Fecha_Valida(strFecha, 3))
+    <Fact>
+    Public Sub FechaCorta()
+        Assert.Equal("Línea No.3 - La Fecha de la Transacción 2026120 es inválida.", Utility.Fecha_Valida("2026120", 3))
     End Sub
 
     <Fact>

@@ -29,9 +29,9 @@ Public Class SecuenciaYDuplicadosTests
     End Sub
 
     <Fact>
-    Public Sub LineaFiltrada_NoSeCarga()
+    Public Sub SinLineasTipo2_NoHayComprobaciones()
         Dim oSecuencia As New SecuenciaYDuplicados
-        oSecuencia.InsertarLineas(Escribir(Linea2("0000010000000001"), Linea2("0000010000000001")), New List(Of String) From {"2||"})
+        oSecuencia.InsertarLineas(Escribir(Linea3(), Linea1()), New List(Of String))
         Assert.Equal("No se puede realizar comprobaciones por que ninguna transacción posee un NIF válido.", oSecuencia.Validate_Secuence())
     End Sub
 
