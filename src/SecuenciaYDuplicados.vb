@@ -53,10 +53,12 @@ Public Class SecuenciaYDuplicados
                 ' The first six characters form the printer series.
                 If LineFields(4).Length < 6 Then
                     strMensaje = strMensaje & "El nif no tiene la longitud esperada; El NIF está incorrecto [" & LineFields(4).ToString & "]" & Environment.NewLine
+                    IntNumLinea += 1
                     Continue For
                 End If
                 If Not IsNumeric(LineFields(4)) Then
                     strMensaje = strMensaje & "El nif no es un número válido; El NIF está incorrecto [" & LineFields(4).ToString & "]" & Environment.NewLine
+                    IntNumLinea += 1
                     Continue For
                 End If
 

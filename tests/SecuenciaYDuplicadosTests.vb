@@ -17,8 +17,8 @@ Public Class SecuenciaYDuplicadosTests
     <Fact>
     Public Sub NifDuplicado_SeReportaEnSusLineas()
         Dim oSecuencia As New SecuenciaYDuplicados
-        oSecuencia.InsertarLineas(Escribir(Linea3(), Linea1(), Linea2("0000010000000001"), Linea2("0000010000000001")), New List(Of String))
-        Assert.Equal("El NIF 0000010000000001 está duplicado en las líneas 3, 4" & Environment.NewLine, oSecuencia.DetermineDuplicated())
+        oSecuencia.InsertarLineas(Escribir(Linea3(), Linea1(), Linea2("12345"), Linea2("00000A0000000009"), Linea2("0000010000000001"), Linea2("0000010000000001")), New List(Of String))
+        Assert.Equal("El NIF 0000010000000001 está duplicado en las líneas 5, 6" & Environment.NewLine, oSecuencia.DetermineDuplicated())
     End Sub
 
     <Fact>
