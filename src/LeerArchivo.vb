@@ -139,7 +139,7 @@ Public Class LeerArchivo
 
                 strLineaLeida = FileReader.ReadLine()
                 ' Empty lines still advance the count so messages match positions in the file.
-                If strLineaLeida IsNot Nothing AndAlso strLineaLeida.Trim = String.Empty Then
+                If strLineaLeida IsNot Nothing AndAlso strLineaLeida = String.Empty Then
                     intLinea += 1
                 End If
 

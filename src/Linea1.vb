@@ -459,13 +459,13 @@ Public Class Linea1
             ' stays inside a field.
             aPipes = Split(strLinea, "||") 'Creando Arreglo a partir del Caracter Pipe
 
-            ' Any field count other than 24, 25, 26, 32 or 33 ends the call with one error and
-            ' Cancelar set, and no field is read.
-            If aPipes.Length <> 24 And aPipes.Length <> 33 And aPipes.Length <> 32 And aPipes.Length <> 26 And aPipes.Length <> 25 Then
+            ' Any field count other than 24, 25, 26, 32 or 33, or fewer than 32 for version "10",
+            ' ends the call with one error and Cancelar set, and no field is read.
+            If aPipes.Length <> 24 And aPipes.Length <> 33 And aPipes.Length <> 32 And aPipes.Length <> 26 And aPipes.Length <> 25 Or (strVersion = "10" And aPipes.Length < 32) Then
                 blnCancelar = True
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - La Estructura del Identificador del Tipo de Línea 1 es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - La Estructura del Identificador del Tipo de Línea 1 es inválido.")
                 Return blnLinea1Valido 'Regresar de la función
             End If
 
@@ -477,7 +477,7 @@ Public Class Linea1
                 ' Cancelar set, until Version is assigned again.
                 strVersion = String.Empty
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Identificador del Tipo de Línea 1 es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Identificador del Tipo de Línea 1 es inválido.")
                 Return blnLinea1Valido 'Regresar de la función
             End If
             ' LINEA1ID takes the file line number only once the type check has passed.
@@ -487,7 +487,7 @@ Public Class Linea1
             If String.IsNullOrEmpty(aPipes(1).Trim()) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo del HASH es requerido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo del HASH es requerido.")
             Else
                 strHASH = aPipes(1).Trim()
             End If
@@ -495,15 +495,15 @@ Public Class Linea1
             If String.IsNullOrEmpty(aPipes(2).Trim()) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo ID Impresora es requerido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo ID Impresora es requerido.")
             ElseIf Not Integer.TryParse(aPipes(2), intIDIMPRESORA) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(2)) & "] del Campo ID Impresora es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(2)) & "] del Campo ID Impresora es inválido.")
             ElseIf intIDIMPRESORA <= 0 Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(2)) & "] del Campo ID Impresora debe ser mayor que Cero(0).")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(2)) & "] del Campo ID Impresora debe ser mayor que Cero(0).")
             End If
 
             ' An empty record count is accepted with no error and leaves lngNUMREG unchanged. A
@@ -512,11 +512,11 @@ Public Class Linea1
             ElseIf Not Long.TryParse(aPipes(3), lngNUMREG) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(3)) & "] del Campo Número de Registros es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(3)) & "] del Campo Número de Registros es inválido.")
             ElseIf lngNUMREG <= 0 Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(3)) & "] del Campo Número de Registros debe ser mayor que Cero(0).")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(3)) & "] del Campo Número de Registros debe ser mayor que Cero(0).")
             End If
 
             ' An empty sales total is accepted. Double.TryParse uses the current culture, so the
@@ -525,24 +525,24 @@ Public Class Linea1
             ElseIf Not Double.TryParse(aPipes(4), dblVENTAS) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(4)) & "] del Campo Monto Total Ventas es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(4)) & "] del Campo Monto Total Ventas es inválido.")
             ElseIf dblVENTAS <= 0 Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(4)) & "] del Campo Monto Total Ventas debe ser mayor que Cero(0).")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(4)) & "] del Campo Monto Total Ventas debe ser mayor que Cero(0).")
             End If
 
             ' ITBIS is optional, and any parsable number passes, including zero and negatives.
             If Not String.IsNullOrEmpty(aPipes(5).Trim()) AndAlso Not Double.TryParse(aPipes(5), dblITBIS) Then
                 blnLinea1Valido = False
                 lngErrores += 1
-                Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(5)) & "] del Campo Monto Total ITBIS es inválido.")
+                Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(5)) & "] del Campo Monto Total ITBIS es inválido.")
             End If
 
             ' Version "10" starts at 11 and version "8" at 6. After the thirteen steps below, NIF
             ' Inicial sits at index 24 or 19, NIF Final at 25 or 20, and the Z report number at 26
             ' or 21. Version 10 therefore needs at least 27 fields, which only the 32 and 33 field
-            ' layouts provide.
+            ' layouts provide, as the structure check above requires.
             If strVersion = "10" Then
                 intElemento = 11
             ElseIf strVersion = "8" Then
@@ -569,7 +569,7 @@ Public Class Linea1
                 If dblVENTAS > 0 Then
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo Número de NIF Inicial es requerido.")
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo Número de NIF Inicial es requerido.")
                 End If
             Else
                 ' NIF_Valido returns an empty string for a valid NIF; otherwise its text is
@@ -582,7 +582,7 @@ Public Class Linea1
                 Else
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(intElemento)) & "] del Campo Número de NIF Inicial es inválido" & Linea1ValidoMsg)
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(intElemento)) & "] del Campo Número de NIF Inicial es inválido" & Linea1ValidoMsg)
                 End If
 
             End If
@@ -593,7 +593,7 @@ Public Class Linea1
                 If dblVENTAS > 0 Then
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo Número de NIF Final es requerido.")
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo Número de NIF Final es requerido.")
                 End If
             Else
                 Linea1ValidoMsg = Utility.NIF_Valido(aPipes(intElemento).Trim())
@@ -602,7 +602,7 @@ Public Class Linea1
                 Else
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(intElemento)) & "] del Campo Número de NIF Final es inválido" & Linea1ValidoMsg)
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(intElemento)) & "] del Campo Número de NIF Final es inválido" & Linea1ValidoMsg)
                 End If
             End If
 
@@ -611,7 +611,7 @@ Public Class Linea1
                 If dblVENTAS > 0 Then
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo Número del Informe Z es requerido.")
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo Número del Informe Z es requerido.")
                 End If
             Else
                 ' NUMZ is a property passed ByRef, so the parsed value, or 0 on failure, is
@@ -619,11 +619,11 @@ Public Class Linea1
                 If Not Long.TryParse(aPipes(intElemento), NUMZ) Then
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(intElemento)) & "] del Campo Número del Informe Z es inválido.")
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(intElemento)) & "] del Campo Número del Informe Z es inválido.")
                 ElseIf NUMZ <= 0 Then
                     blnLinea1Valido = False
                     lngErrores += 1
-                    Call Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(intElemento)) & "] del Campo Número del Informe Z debe ser mayor que Cero(0).")
+                    Call Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(intElemento)) & "] del Campo Número del Informe Z debe ser mayor que Cero(0).")
                 End If
             End If
 
@@ -635,6 +635,8 @@ Public Class Linea1
 
             Return blnLinea1Valido 'Regresar de la función
         Catch ex As Exception
+            blnLinea1Valido = False
+            lngErrores += 1
             Call Utility.InformacionInsertar("Error: " & ex.Message)
         End Try
         Return blnLinea1Valido

@@ -478,7 +478,7 @@ Public Function Validar() As Boolean
    blnCancelar = True
    blnError = False
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - La Estructura del Identificador del Tipo de Línea 2 es inválido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - La Estructura del Identificador del Tipo de Línea 2 es inválido.")
    Return blnError
   End If
 
@@ -489,7 +489,7 @@ Public Function Validar() As Boolean
    blnError = False
    strVersion = String.Empty
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Identificador del Tipo de Línea 2 es inválido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Identificador del Tipo de Línea 2 es inválido.")
    Return blnError
   End If
 
@@ -502,11 +502,11 @@ Public Function Validar() As Boolean
   If String.IsNullOrEmpty(aPipes(1).Trim) Then
    blnError = False
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo RNC Retail es requerido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo RNC Retail es requerido.")
   ElseIf Not Utility.RncValido(aPipes(1).Trim) Then
    blnError = False
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(1)) & "] del Campo RNC Retail es inválido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(1)) & "] del Campo RNC Retail es inválido.")
   End If
   ' RNC Retail is stored even when it failed validation. Only blnError and the log record the
   ' failure.
@@ -515,20 +515,20 @@ Public Function Validar() As Boolean
   If String.IsNullOrEmpty(aPipes(4).Trim) Then
    blnError = False
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo NIF es requerido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo NIF es requerido.")
   Else
    Dim NifError As String = Utility.NIF_Valido(aPipes(4).Trim)
    If Not String.IsNullOrEmpty(NifError) Then
     blnError = False
     lngErrores += 1
-    Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El Valor [" & Format("{0}", aPipes(4)) & "] del Campo NIF es inválido. " & NifError)
+    Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El Valor [" & String.Format("{0}", aPipes(4)) & "] del Campo NIF es inválido. " & NifError)
    End If
   End If
  ''Fecha
   If String.IsNullOrEmpty(aPipes(5).Trim) Then
    blnError = False
    lngErrores += 1
-   Utility.InformacionInsertar("Línea No." & Format("{0}", lngLineFile) & " - El campo Fecha es requerido.")
+   Utility.InformacionInsertar("Línea No." & String.Format("{0}", lngLineFile) & " - El campo Fecha es requerido.")
   Else
    Dim FechaError As String = Utility.Fecha_Valida(aPipes(5).Trim, lngLineFile)
    If String.IsNullOrEmpty(FechaError) Then

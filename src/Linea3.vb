@@ -362,7 +362,7 @@ Public Class Linea3
                 blnOK = False
                 strVersion = String.Empty
                 lngErrores += 1
-                InformacionInsertar("Línea No." & Format("{0}", 1) & " - La Estructura del Identificador del Tipo de Línea 3 es inválido.")
+                InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - La Estructura del Identificador del Tipo de Línea 3 es inválido.")
                 ' Exit Function returns the function's default False, which matches blnOK.
                 Exit Function
             End If
@@ -374,7 +374,7 @@ Public Class Linea3
                 blnOK = False
                 strVersion = String.Empty
                 lngErrores += 1
-                InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Identificador del Tipo de Línea 3 es inválido.")
+                InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Identificador del Tipo de Línea 3 es inválido.")
                 Exit Function
             End If
 
@@ -393,7 +393,7 @@ Public Class Linea3
             If String.IsNullOrEmpty(aPipes(1).Trim()) Then
                 blnOK = False
                 lngErrores += 1
-                InformacionInsertar("Línea No." & Format("{0}", 1) & " - El campo del HASH es requerido.")
+                InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El campo del HASH es requerido.")
             Else
                 strHASH = aPipes(1).Trim()
             End If
@@ -404,19 +404,19 @@ Public Class Linea3
             If String.IsNullOrEmpty(aPipes(2).Trim()) Then
                 blnOK = False
                 lngErrores += 1
-                InformacionInsertar("Línea No." & Format("{0}", 1) & " - El campo Número de Registros es requerido.")
+                InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El campo Número de Registros es requerido.")
             Else
                 ' TryParse reads the untrimmed piece, and its default style allows surrounding
                 ' blanks. On failure lngNUMREG becomes 0.
                 If Not Long.TryParse(aPipes(2), lngNUMREG) Then
                     blnOK = False
                     lngErrores += 1
-                    InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Valor [" & Format("{0}", aPipes(2)) & "] del Campo Número de Registros es inválido.")
+                    InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Valor [" & String.Format("{0}", aPipes(2)) & "] del Campo Número de Registros es inválido.")
                 Else
                     If lngNUMREG <= 0 Then
                         blnOK = False
                         lngErrores += 1
-                        InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Valor [" & Format("{0}", aPipes(2)) & "] del Campo Número de Registros debe ser mayor que Cero(0).")
+                        InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Valor [" & String.Format("{0}", aPipes(2)) & "] del Campo Número de Registros debe ser mayor que Cero(0).")
                     End If
                 End If
             End If
@@ -427,7 +427,7 @@ Public Class Linea3
             If String.IsNullOrEmpty(aPipes(3).Trim()) Then
                 blnOK = False
                 lngErrores += 1
-                InformacionInsertar("Línea No." & Format("{0}", 1) & " - El campo Monto Total Ventas es requerido.")
+                InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El campo Monto Total Ventas es requerido.")
             Else
                 ' Double.TryParse follows the current culture, so the decimal and thousands
                 ' separators depend on the machine's regional settings. On failure dblVENTAS
@@ -435,12 +435,12 @@ Public Class Linea3
                 If Not Double.TryParse(aPipes(3), dblVENTAS) Then
                     blnOK = False
                     lngErrores += 1
-                    InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Valor [" & Format("{0}", aPipes(3)) & "] del Campo Monto Total Ventas es inválido.")
+                    InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Valor [" & String.Format("{0}", aPipes(3)) & "] del Campo Monto Total Ventas es inválido.")
                 Else
                     If dblVENTAS <= 0 Then
                         blnOK = False
                         lngErrores += 1
-                        InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Valor [" & Format("{0}", aPipes(3)) & "] del Campo Monto Total Ventas debe ser mayor que Cero(0).")
+                        InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Valor [" & String.Format("{0}", aPipes(3)) & "] del Campo Monto Total Ventas debe ser mayor que Cero(0).")
                     End If
                 End If
             End If
@@ -454,7 +454,7 @@ Public Class Linea3
                 If Not Double.TryParse(aPipes(4), dblITBIS) Then
                     blnOK = False
                     lngErrores += 1
-                    InformacionInsertar("Línea No." & Format("{0}", 1) & " - El Valor [" & Format("{0}", aPipes(4)) & "] del Campo Monto Total ITBIS es inválido.")
+                    InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Valor [" & String.Format("{0}", aPipes(4)) & "] del Campo Monto Total ITBIS es inválido.")
                 End If
             End If
 

@@ -76,14 +76,13 @@ Public Class Lineas1DTO
         For Each id In ids
             Dim zgrouped = From p In impresZ Where p.IDIMPRESORA = id Order By p.NUMZ Select NUMZ = p.NUMZ, IDIMPRESORA = p.IDIMPRESORA
             ' Each id comes from the same list, so First never fails. With Z 3, 4, 7, it reports
-            ' 5, sig jumps to 8, and 6 is not named. Gaps before the lowest Z or after the highest
-            ' Z are not found.
+            ' 5 and 6. Gaps before the lowest Z or after the highest Z are not found.
             sig = zgrouped.First.NUMZ
             For Each Item In zgrouped
-                If sig <> Item.NUMZ Then
+                Do While sig <> Item.NUMZ
                     strRetorno.AppendLine(String.Format("Falta el Z Número {0} del ID de Impresora {1}.", sig, Item.IDIMPRESORA))
-                    sig = Item.NUMZ
-                End If
+                    sig = sig + 1
+                Loop
                 sig = sig + 1
             Next
 

@@ -158,9 +158,10 @@ Public Class SecuenciaYDuplicados
             longBefore = Convert.ToInt64(lstStr(0).Secuencia)
             longNow = Convert.ToInt64(lstStr(lstStr.Count - 1).Secuencia)
             ' With unique, gap-free sequences, max minus min equals count minus one; receipts 10
-            ' to 14 give 4 for five entries.
+            ' to 14 give 4 for five entries. A repeated number can hide a missing one, so 10, 11,
+            ' 11, 13 is also walked.
             Salto = longNow - longBefore
-            If Salto <> item.Printers.Count - 1 Then
+            If Salto <> item.Printers.Count - 1 Or lstStr.Select(Function(x) x.Secuencia).Distinct().Count() <> item.Printers.Count Then
                 strMessage = strMessage & "La impresora con serie " & item.SerieImpresora & " posee incongruencia en la secuencia de NIFs. " & Environment.NewLine
                 strMessage &= TestSecuence(lstStr)
             End If

@@ -96,9 +96,10 @@ Public Class Utility
                 End If
                 Return (Residuo - Suma)
             End If
-            ' Other lengths return 0, and any exception falls through to the implicit 0.
+            ' Other lengths return 0. An exception returns -1, which no check digit matches.
             Return 0
         Catch ex As Exception
+            Return -1
         End Try
     End Function
 

@@ -12,18 +12,21 @@ Public Class LeerArchivoTests
 
     <Fact>
     Public Sub ArchivoConErrores_NombraLasLineas()
-        Dim oLeerArchivo As New LeerArchivo(Escribir(Linea3(), Linea1(), Linea2(NIF1, "123456787"), Linea2(NIF2, strFecha:="20261341")))
+        Dim oLeerArchivo As New LeerArchivo(Escribir(Linea3(), Linea1(), Linea2(NIF1, "123456787"), Linea2(NIF2, "1{", "20261341"), Linea1("2").Replace("A1B2C3||1||", "A1B2C3||1{||")))
         Assert.False(oLeerArchivo.ValidarArchivo())
         Assert.Contains("Línea No.3 - El Valor [123456787] del Campo RNC Retail es inválido.", Utility.Mensajes)
+        Assert.Contains("Línea No.4 - El Valor [1{] del Campo RNC Retail es inválido.", Utility.Mensajes)
         Assert.Contains("Línea No.4 - La Fecha de la Transacción 20261341 es inválida.", Utility.Mensajes)
+        Assert.Contains("Línea No.5 - El Valor [1{] del Campo ID Impresora es inválido.", Utility.Mensajes)
     End Sub
 
     <Fact>
     Public Sub ZRepetidoYFaltante_SeReportan()
-        Dim unused As New LeerArchivo(Escribir(Linea3(), Linea1("1"), Linea2(NIF1), Linea1("1"), Linea2(NIF2), Linea1("3"), Linea2(NIF2)))
+        Dim unused As New LeerArchivo(Escribir(Linea3(), Linea1("1"), Linea2(NIF1), Linea1("1"), Linea2(NIF2), Linea1("4"), Linea2(NIF2)))
         Assert.Contains("La Linea No.2 Con el NIF 1 y el Z No.1 esta Duplicado.", Utility.Mensajes)
         Assert.Contains("La Linea No.4 Con el NIF 1 y el Z No.1 esta Duplicado.", Utility.Mensajes)
         Assert.Contains("Falta el Z Número 2 del ID de Impresora 1.", Utility.Mensajes)
+        Assert.Contains("Falta el Z Número 3 del ID de Impresora 1.", Utility.Mensajes)
     End Sub
 
     <Fact>

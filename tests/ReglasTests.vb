@@ -24,6 +24,20 @@ Public Class ReglasTests
         Assert.Equal("Línea No." & intLinea & " - La Estructura del Identificador del Tipo de Línea " & strTipo & " es inválido." & Environment.NewLine, Utility.Mensajes)
     End Sub
 
+    <Fact>
+    Public Sub Linea1CortaParaLaVersion10()
+        Dim oLeerArchivo As New LeerArchivo(Escribir(Linea3() & "||||||||||", Linea1(), Linea2("0000010000000001")))
+        Assert.False(oLeerArchivo.ValidarArchivo())
+        Assert.Equal("Línea No.2 - La Estructura del Identificador del Tipo de Línea 1 es inválido." & Environment.NewLine, Utility.Mensajes)
+    End Sub
+
+    <Fact>
+    Public Sub ExcepcionEnLinea1_CuentaComoError()
+        ' The ten-digit sequence of the NIF Inicial is beyond the Integer range.
+        Dim oLeerArchivo As New LeerArchivo(Escribir(Linea3(), Linea1().Replace("0000010000000001", "0000019999999999"), Linea2("0000010000000001"), Linea2("0000010000000002")))
+        Assert.False(oLeerArchivo.ValidarArchivo())
+    End Sub
+
     <Theory>
     <InlineData("123456786", True)>
     <InlineData("123456787", False)>

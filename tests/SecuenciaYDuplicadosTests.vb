@@ -3,11 +3,13 @@ Public Class SecuenciaYDuplicadosTests
     <Fact>
     Public Sub SaltoEnSecuencia_ConPeriodoEImpresora()
         Dim oSecuencia As New SecuenciaYDuplicados
-        Dim strFile As String = Escribir(Linea3(), Linea1(), Linea2("0000010000000001"), Linea2("0000010000000003"), Linea2("0000020000000001"))
+        Dim strFile As String = Escribir(Linea3(), Linea1(), Linea2("0000010000000001"), Linea2("0000010000000003"), Linea2("0000020000000001"), Linea2("0000010000000001"))
         Assert.Equal(String.Empty, oSecuencia.InsertarLineas(strFile, New List(Of String)))
-        Assert.Equal(String.Empty, oSecuencia.DetermineDuplicated())
+        Assert.Equal("El NIF 0000010000000001 está duplicado en las líneas 3, 6" & Environment.NewLine, oSecuencia.DetermineDuplicated())
         Dim strMensaje As String = oSecuencia.Validate_Secuence()
         Assert.Contains("La impresora con serie 000001 posee incongruencia en la secuencia de NIFs.", strMensaje)
+        ' The repeated 1 would hide the missing 2 from a count of the range alone.
+        Assert.Contains("Salto en la secuencia 1; Línea 6;", strMensaje)
         Assert.Contains("Salto en la secuencia 3; Línea 4;", strMensaje)
         Assert.DoesNotContain("000002", strMensaje)
         Assert.Equal("202612", oSecuencia.strPeriodo)
