@@ -11,12 +11,12 @@ Private strRNCRETAIL As String = String.Empty
 Private intSUCURSAL As Integer = 0
 Private intCAJA As Integer = 0
 Private strNIF As String = String.Empty
-Private intNIFISharedPRESORA As Integer = 0
+Private intNIFIMPRESORA As Integer = 0
 Private intNIFSECUENCIA As Integer = 0
 Private strFECHA As String = String.Empty
 Private strHORA As String = String.Empty
 Private intTDOCTO As Integer = 0
-Private intTSUBDCTO As String = String.Empty
+Private strTSUBDCTO As String = String.Empty
 Private strRNCCLI As String = String.Empty
 Private strNCF As String = String.Empty
 Private strNCF11POS As String = String.Empty
@@ -200,10 +200,10 @@ Public Property TDOCTO() As Integer
 End Property
 Public Property TSUBDCTO() As String
  Get
-  TSUBDCTO = intTSUBDCTO
+  TSUBDCTO = strTSUBDCTO
  End Get
  Set(ByVal value As String)
-  intTSUBDCTO = value
+  strTSUBDCTO = value
  End Set
 End Property
 Public Property RNCCLI() As String
@@ -484,7 +484,7 @@ Public Function Validar() As Boolean
 
   ' A wrong line-type marker also clears strVersion. Every later Validar call then returns early
   ' with Cancelar set until Version is assigned again.
-  If aPipes(0).ToString.Trim <> "2" Then
+  If aPipes(0).Trim <> "2" Then
    blnCancelar = True
    blnError = False
    strVersion = String.Empty
@@ -560,9 +560,6 @@ End Function
 ''' a failing field falls back to 0, Nothing or the raw text.
 ''' </summary>
 Public Sub AssingValues(ByVal ValuesList As String())
- Dim intMin As Integer = 0
- Dim intMax As Integer = 0
-
  ' Colons are removed first so a time written with separators reaches ValidateHours as six
  ' digits.
  ValuesList(6) = ValuesList(6).Replace(":", "") 'Remuevo el símbolo 
@@ -595,8 +592,8 @@ Public Sub AssingValues(ByVal ValuesList As String())
   'intTDOCTO, 
   intTDOCTO = If(String.IsNullOrEmpty(ValuesList(7).Trim()), ErrorWriterReturnNothing("El tipo de documento no puede estar vacío. Línea: " & Format(lngLineFile, "##,##0")), ErrorN32(ValuesList(7), "El campo TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(7) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0"), True))
 
-  'intTSUBDCTO, 
-  intTSUBDCTO = If(String.IsNullOrEmpty(ValuesList(8).Trim()), Nothing, ValidateRange(ErrorN32(ValuesList(8), "El campo SUB-TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(8) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0")), 1, 4, "Sub Tipo Documento", Format(lngLineFile, "##,##0")))
+  'strTSUBDCTO, 
+  strTSUBDCTO = If(String.IsNullOrEmpty(ValuesList(8).Trim()), Nothing, ValidateRange(ErrorN32(ValuesList(8), "El campo SUB-TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(8) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0")), 1, 4, "Sub Tipo Documento", Format(lngLineFile, "##,##0")))
 
   'strRNCCLI, 
   strRNCCLI = If(String.IsNullOrEmpty(ValuesList(9).Trim()), "", (If(ValidateRNC2(ValuesList(9).Trim(), Format(lngLineFile, "##,##0")), ValuesList(9).Trim(), ErrorWriterReturnNothing("El RNC del Cliente no es válido en la línea " & Format(lngLineFile, "##,##0")))))
@@ -608,7 +605,7 @@ Public Sub AssingValues(ByVal ValuesList As String())
   strNCFAFECTADO = If(String.IsNullOrEmpty(ValuesList(11)), Nothing, ValuesList(11))
 
   'dblMtoVENTAS, 
-  If intTSUBDCTO = "2" Then
+  If strTSUBDCTO = "2" Then
 
 
    If (String.IsNullOrEmpty(ValuesList(12).Trim())) Then
@@ -717,8 +714,8 @@ Public Sub AssingValues(ByVal ValuesList As String())
   'intTDOCTO, 
   intTDOCTO = If(String.IsNullOrEmpty(ValuesList(7).Trim()), ErrorWriterReturnNothing("El tipo de documento no puede estar vacío. Línea: " & Format(lngLineFile, "##,##0")), ErrorN32(ValuesList(7), "El campo TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(7) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0"), True))
 
-  'intTSUBDCTO, 
-  intTSUBDCTO = If(String.IsNullOrEmpty(ValuesList(8).Trim()), Nothing, ValidateRange(ErrorN32(ValuesList(8), "El campo SUB-TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(8) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0")), 1, 4, "Sub Tipo Documento", Format(lngLineFile, "##,##0")))
+  'strTSUBDCTO, 
+  strTSUBDCTO = If(String.IsNullOrEmpty(ValuesList(8).Trim()), Nothing, ValidateRange(ErrorN32(ValuesList(8), "El campo SUB-TIPO DE DOCUMENTO no es un número válido. Valor: " & ValuesList(8) & " no posee el formato esperado en la línea " & Format(lngLineFile, "##,##0")), 1, 4, "Sub Tipo Documento", Format(lngLineFile, "##,##0")))
 
   'strRNCCLI, 
   strRNCCLI = If(String.IsNullOrEmpty(ValuesList(9).Trim()), "", (If(ValidateRNC2(ValuesList(9).Trim(), Format(lngLineFile, "##,##0")), ValuesList(9).Trim(), ErrorWriterReturnNothing("El RNC del Cliente no es válido en la línea " & Format(lngLineFile, "##,##0")))))
@@ -730,7 +727,7 @@ Public Sub AssingValues(ByVal ValuesList As String())
   strNCFAFECTADO = If(String.IsNullOrEmpty(ValuesList(11)), Nothing, ValuesList(11))
 
   'dblMtoVENTAS, 
-  If intTSUBDCTO = "2" Then
+  If strTSUBDCTO = "2" Then
 
 
    If (String.IsNullOrEmpty(ValuesList(12).Trim())) Then
@@ -805,8 +802,6 @@ End Sub
 ''' are resolved at run time.
 ''' </summary>
 Public Function NoDecimals(ByVal strValue) As String
- Dim defaultValue As String = String.Empty
-
  If strValue.Trim.Contains(".") Then
   Return strValue.Trim.Substring(0, strValue.Trim.IndexOf("."))
  End If
@@ -921,7 +916,7 @@ Public Function ValidateRNC2(ByVal strRNC As String, Optional ByVal strNoLinea A
   Next
 
   For Each varL As String In Numerics
-   tmpStrRNC = tmpStrRNC.Replace(varL.ToString(), String.Empty)
+   tmpStrRNC = tmpStrRNC.Replace(varL, String.Empty)
    If strRNC.Contains(varL) Then tmpNumeric = True
   Next
 
@@ -980,21 +975,21 @@ End Function
 ''' and negative values are logged with the same message and also come back as 0.
 ''' </summary>
 Public Function ErrorN32(val As String, Optional strMessage As String = "", Optional validateGreaterThanZero As Boolean = False) As Integer
- Dim test As Integer = 0
+ Dim intValor As Integer = 0
 
- If Int32.TryParse(val.Trim(), test) = False Then
+ If Int32.TryParse(val.Trim(), intValor) = False Then
   Utility.InformacionInsertar(strMessage)
   Return 0
  Else
   If validateGreaterThanZero = True Then
-   If test <= 0 Then
+   If intValor <= 0 Then
     Utility.InformacionInsertar(strMessage)
     Return 0
    End If
   End If
  End If
 
- Return test
+ Return intValor
 End Function
 
 
@@ -1003,21 +998,21 @@ End Function
 ''' a value of zero or less are both logged and returned as Decimal.Zero.
 ''' </summary>
 Public Function ErrorDBL(val As String, Optional strMessage As String = "", Optional validateGreaterThanZero As Boolean = False) As Decimal
- Dim test As Decimal = Decimal.Zero
+ Dim decValor As Decimal = Decimal.Zero
 
- If Decimal.TryParse(val.Trim(), test) = False Then
+ If Decimal.TryParse(val.Trim(), decValor) = False Then
   Utility.InformacionInsertar(strMessage)
   Return Decimal.Zero
  Else
   If validateGreaterThanZero = True Then
-   If test <= Decimal.Zero Then
+   If decValor <= Decimal.Zero Then
     Utility.InformacionInsertar(strMessage)
     Return Decimal.Zero
    End If
   End If
  End If
 
- Return test
+ Return decValor
 End Function
 
 #End Region
