@@ -54,7 +54,7 @@ Public Class Linea1
     Private lngLineFile As Long 'Numero de Linea del Archivo
     Private intElemento As Integer
     Private blnCancelar As Boolean
-    Private olinea1DTO As Lineas1DTO
+    Private oLineas1DTO As Lineas1DTO
 
     Public Sub New()
 
@@ -62,10 +62,10 @@ Public Class Linea1
 
     Public Property Lineas1DTO As Lineas1DTO
         Get
-            Return olinea1DTO
+            Return oLineas1DTO
         End Get
         Set(value As Lineas1DTO)
-            olinea1DTO = value
+            oLineas1DTO = value
         End Set
     End Property
 
@@ -630,7 +630,7 @@ Public Class Linea1
             ' Only a line that passed every check reaches the DTO. Lineas1DTO must be assigned
             ' before Validar is called.
             If blnLinea1Valido Then
-                olinea1DTO.AgregarLinea(lngLineFile, intIDIMPRESORA, NIFINICIAL, NIFFINAL, NUMZ)
+                oLineas1DTO.AgregarLinea(lngLineFile, intIDIMPRESORA, NIFINICIAL, NIFFINAL, NUMZ)
             End If
 
             Return blnLinea1Valido 'Regresar de la función
