@@ -5,7 +5,7 @@ Public Class LeerArchivo
     Private intLinea As Long
     Private intSecLinea2 As Long
     Private strLVMLeer As String = String.Empty
-    Private lngErrores As New Long
+    Private lngErrores As Long
     Private aPipes() As String
     Private atLinea() As String
     Private oLinea1 As Linea1
@@ -323,9 +323,9 @@ Salida:
                 End If
             End If
         Catch ex As AccessViolationException
-            Throw New Exception("Error: " & ex.StackTrace.ToString)
+            Throw New Exception("Error: " & ex.StackTrace)
         Catch ex As Exception
-            Throw New Exception("Error: " & ex.StackTrace.ToString)
+            Throw New Exception("Error: " & ex.StackTrace)
         End Try
 
         ' Returns the dialog's FileName whether or not OK was pressed.

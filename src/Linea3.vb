@@ -49,7 +49,7 @@ Public Class Linea3
 
 
     ''' <summary>
-    ''' Contiene los datos Serapados UnIcamenTe Por Comas.
+    ''' Contiene los datos Separados Únicamente Por Comas.
     ''' </summary>
     ''' <remarks>Estos datos se agregarán como los retornados por ATINFO().</remarks>
     Dim strLinea As String = String.Empty
@@ -363,8 +363,7 @@ Public Class Linea3
                 strVersion = String.Empty
                 lngErrores += 1
                 InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - La Estructura del Identificador del Tipo de Línea 3 es inválido.")
-                ' Exit Function returns the function's default False, which matches blnOK.
-                Exit Function
+                Return blnOK
             End If
 
             ' Runs only after the count check, so index 0 exists. Once trimmed, the type must be
@@ -375,7 +374,7 @@ Public Class Linea3
                 strVersion = String.Empty
                 lngErrores += 1
                 InformacionInsertar("Línea No." & String.Format("{0}", 1) & " - El Identificador del Tipo de Línea 3 es inválido.")
-                Exit Function
+                Return blnOK
             End If
 
             ' The version follows the piece count alone: 13 or 14 pieces is version 8, and 18 or
