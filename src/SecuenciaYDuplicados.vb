@@ -21,29 +21,28 @@ Public Class SecuenciaYDuplicados
     ''' Funcion que inserta líneas.
     ''' </summary>
     ''' <param name="strDirFile">Directorio del archivo para leer.</param>
-    ''' <param name="lstAllowedList">Textos que, presentes al inicio de una línea, hacen que esta se omita.</param>
+    ''' <param name="lstTextosOmitir">Textos que, presentes al inicio de una línea, hacen que esta se omita.</param>
     ''' <returns></returns>
-    Public Function InsertarLineas(ByVal strDirFile As String, ByVal lstAllowedList As List(Of String)) As String
+    Public Function InsertarLineas(ByVal strDirFile As String, ByVal lstTextosOmitir As List(Of String)) As String
         Dim IntNumLinea As Integer = 0
         Dim Pos As Integer = 0
         Dim strMensaje As String = String.Empty
-        Dim strMensaje2 As String = String.Empty
-        Dim blnDuplicado As Boolean = False
+        Dim blnOmitir As Boolean = False
         Dim Transaccion As New NifValidate
         For Each StrLineas As String In File.ReadAllLines(strDirFile)
-            For Each FilterCarac As String In lstAllowedList
+            For Each FilterCarac As String In lstTextosOmitir
                 ' InStr is one-based and returns 0 when absent, so only matches starting within
                 ' the first 59 characters skip the line.
                 Pos = InStr(StrLineas, FilterCarac, CompareMethod.Text)
                 If Pos > 0 And Pos < 60 Then
-                    blnDuplicado = True
+                    blnOmitir = True
                     Exit For
                 End If
             Next
             ' Filtered lines still advance the line counter.
-            If blnDuplicado Then
+            If blnOmitir Then
                 IntNumLinea += 1
-                blnDuplicado = False
+                blnOmitir = False
                 Continue For
             End If
             ' Fields are separated by "||"; type-2 lines hold the NIF in field 4 and the date in
@@ -52,12 +51,12 @@ Public Class SecuenciaYDuplicados
             If LineFields(0) = "2" Then
                 ' The first six characters form the printer series.
                 If LineFields(4).Length < 6 Then
-                    strMensaje = strMensaje & "El nif no tiene la longitud esperada; El NIF está incorrecto [" & LineFields(4).ToString & "]" & Environment.NewLine
+                    strMensaje = strMensaje & "El nif no tiene la longitud esperada; El NIF está incorrecto [" & LineFields(4) & "]" & Environment.NewLine
                     IntNumLinea += 1
                     Continue For
                 End If
                 If Not IsNumeric(LineFields(4)) Then
-                    strMensaje = strMensaje & "El nif no es un número válido; El NIF está incorrecto [" & LineFields(4).ToString & "]" & Environment.NewLine
+                    strMensaje = strMensaje & "El nif no es un número válido; El NIF está incorrecto [" & LineFields(4) & "]" & Environment.NewLine
                     IntNumLinea += 1
                     Continue For
                 End If
@@ -74,7 +73,7 @@ Public Class SecuenciaYDuplicados
                     Transaccion.Secuencia = Convert.ToInt32(LineFields(4).Substring(6))
 
                     Try
-                        If Not String.IsNullOrWhiteSpace(LineFields(5).ToString) Then
+                        If Not String.IsNullOrWhiteSpace(LineFields(5)) Then
                             Transaccion.Fecha = DateTime.ParseExact(LineFields(5), "yyyyMMdd", CultureInfo.InvariantCulture)
                         End If
                     Catch ex As Exception
@@ -89,7 +88,7 @@ Public Class SecuenciaYDuplicados
                 lstTransacciones.Add(Transaccion)
             End If
             IntNumLinea += 1
-            blnDuplicado = False
+            blnOmitir = False
 
         Next
         Return strMensaje
@@ -132,8 +131,8 @@ Public Class SecuenciaYDuplicados
     Public Function Validate_Secuence() As String
         Dim lstStr As List(Of NifValidate)
         Dim Salto As Integer
-        Dim longBefore As Int64
-        Dim longNow As Int64
+        Dim lngMenor As Int64
+        Dim lngMayor As Int64
         Dim strMessage As String = String.Empty
 
         Dim lstPrinters = (From n In lstTransacciones Group By n.SerieImpresora Into Printers = ToList()).ToList
@@ -155,12 +154,12 @@ Public Class SecuenciaYDuplicados
         strMostCommonPrinter = lstGroupPrinters(0).Printers(0).SerieImpresora
         For Each item In lstPrinters
             lstStr = item.Printers.OrderBy(Function(x) x.Secuencia).ToList
-            longBefore = Convert.ToInt64(lstStr(0).Secuencia)
-            longNow = Convert.ToInt64(lstStr(lstStr.Count - 1).Secuencia)
+            lngMenor = lstStr(0).Secuencia
+            lngMayor = lstStr(lstStr.Count - 1).Secuencia
             ' With unique, gap-free sequences, max minus min equals count minus one; receipts 10
             ' to 14 give 4 for five entries. A repeated number can hide a missing one, so 10, 11,
             ' 11, 13 is also walked.
-            Salto = longNow - longBefore
+            Salto = lngMayor - lngMenor
             If Salto <> item.Printers.Count - 1 Or lstStr.Select(Function(x) x.Secuencia).Distinct().Count() <> item.Printers.Count Then
                 strMessage = strMessage & "La impresora con serie " & item.SerieImpresora & " posee incongruencia en la secuencia de NIFs. " & Environment.NewLine
                 strMessage &= TestSecuence(lstStr)
@@ -181,13 +180,13 @@ Public Class SecuenciaYDuplicados
         ' The walk expects the smallest value first and then each next integer. On a mismatch it
         ' reports once and resumes from that value plus one, so sorted 10, 11, 11, 12 reports the
         ' second 11 as a jump.
-        intSecuence = Convert.ToInt64(transactions(0).Secuencia)
+        intSecuence = transactions(0).Secuencia
         For Each item As NifValidate In transactions
-            If Convert.ToInt64(item.Secuencia) <> intSecuence Then
+            If item.Secuencia <> intSecuence Then
                 ' NoFila is zero-based, so one is added for display. A transaction whose date
                 ' failed to parse prints 0001-01-01.
                 strMessage &= "Salto en la secuencia " & item.Secuencia & "; Línea " & (item.NoFila + 1).ToString & ";  NIF Anterior: " & strNif & ";  NIF Siguiente: " & item.NIF & "; Fecha: " & item.Fecha.ToString("yyyy-MM-dd") & Environment.NewLine
-                intSecuence = Convert.ToInt64(item.Secuencia) + 1
+                intSecuence = item.Secuencia + 1
             Else
                 intSecuence += 1
             End If
