@@ -39,19 +39,19 @@ Public Class Lineas1DTO
         Dim strRetorno As New StringBuilder("")
 
         ' Count(p.NUMZ <> 0) skips Z 0, so repeated zeros never pass Cantidad > 1.
-        Dim Varray = From p In lstLineas1File
-                     Group By p.IDIMPRESORA, p.NUMZ Into Cantidad = Count(p.NUMZ <> 0)
-                     Where Cantidad > 1
-                     Select IDIMPRESORA, NUMZ, Cantidad
+        Dim ZRepetidos = From p In lstLineas1File
+                         Group By p.IDIMPRESORA, p.NUMZ Into Cantidad = Count(p.NUMZ <> 0)
+                         Where Cantidad > 1
+                         Select IDIMPRESORA, NUMZ, Cantidad
 
-        For Each Line In Varray
+        For Each ZRepetido In ZRepetidos
 
             ' Lists every line in the repeated group, not only the extra ones, so a Z that appears
             ' three times yields three messages.
-            Dim numveces = From p In lstLineas1File Where p.IDIMPRESORA = Line.IDIMPRESORA And p.NUMZ = Line.NUMZ _
-                          Select p.LineaNumero, p.IDIMPRESORA, p.NUMZ
+            Dim LineasRepetidas = From p In lstLineas1File Where p.IDIMPRESORA = ZRepetido.IDIMPRESORA And p.NUMZ = ZRepetido.NUMZ _
+                                  Select p.LineaNumero, p.IDIMPRESORA, p.NUMZ
 
-            For Each item In numveces
+            For Each item In LineasRepetidas
                 strRetorno.AppendLine(String.Format("La Linea No.{0} Con el NIF {1} y el Z No.{2} esta Duplicado.", item.LineaNumero, item.IDIMPRESORA, item.NUMZ))
             Next
 
